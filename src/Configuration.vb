@@ -46,7 +46,7 @@ Public Class Configuration
         Dim intStart As Integer
         Dim intPostID As Integer
 
-        strRSS = objRSS.download_rss(txtKey.Text, "http://")
+        strRSS = objRSS.download_rss(txtKey.Text, My.Settings.FeedAddress & txtKey.Text)
 
         If strRSS = "" Then
             MsgBox("Couldn't download data. Are you connected to the net?", , "Alert")

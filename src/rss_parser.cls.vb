@@ -117,6 +117,8 @@ Public Class rss_parser
 
             myStreamReader = New System.IO.StreamReader(myWebResponse.GetResponseStream())
             myResponseString = myStreamReader.ReadToEnd()
+            ' Closing frees the connection for the next poll.
+            myWebResponse.Close()
         Catch ex As Exception
             myResponseString = ""
         End Try

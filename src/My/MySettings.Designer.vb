@@ -42,5 +42,29 @@ Partial Friend NotInheritable Class MySettings
             Return defaultInstance
         End Get
     End Property
+
+    <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
+    Public ReadOnly Property FeedAddress() As String
+        Get
+            Return CType(Me("FeedAddress"), String)
+        End Get
+    End Property
 End Class
+End Namespace
+
+Namespace My
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute(), _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute()> _
+    Friend Module MySettingsProperty
+
+        <Global.System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")> _
+        Friend ReadOnly Property Settings() As Global.LiveAlert.My.MySettings
+            Get
+                Return Global.LiveAlert.My.MySettings.Default
+            End Get
+        End Property
+    End Module
 End Namespace
