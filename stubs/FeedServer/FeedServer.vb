@@ -28,16 +28,12 @@ Public Class FeedServer
         System.Threading.Thread.Sleep(System.Threading.Timeout.Infinite)
     End Sub
 
-    ' Starts listening and answers requests on a background thread until Stop.
+    ' Starts listening and answers requests on a background thread while the program runs.
     Public Sub Start()
         listener.Start()
         Dim thread As New System.Threading.Thread(AddressOf serve)
         thread.IsBackground = True
         thread.Start()
-    End Sub
-
-    Public Sub [Stop]()
-        listener.Close()
     End Sub
 
     Private Sub serve()
