@@ -63,8 +63,8 @@ Public Class Configuration
             ' Text comparison ignores case, so "P=" also matches.
             intStart = InStr(strLink, "p=", CompareMethod.Text)
             If intStart > 0 Then
-                ' Everything after "p=" must be a number, e.g. a link ending "?p=4521" saves 4521.
-                intPostID = CInt(Mid(strLink, intStart + 2))
+                ' The number right after "p=" is taken, e.g. a link ending "?p=4521#more" saves 4521.
+                intPostID = CInt(Val(Mid(strLink, intStart + 2)))
                 SaveSetting("ForexAlert", "Settings", "PostID", intPostID.ToString)
                 ' A feed item alone is not enough to enable OK; its link must also carry a post
                 ' number.

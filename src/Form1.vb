@@ -51,7 +51,7 @@ Public Class Form1
         If intStart = 0 Then
             Exit Sub
         End If
-        intPostID = CInt(Mid(arrItem(3), intStart + 2))
+        intPostID = CInt(Val(Mid(arrItem(3), intStart + 2)))
 
         If intPostID > CInt(GetSetting("ForexAlert", "Settings", "PostID", "0")) Then
             txtAlert.Text = arrItem(1) & vbCrLf & arrItem(2) & vbCrLf & vbCrLf & arrItem(4)

@@ -112,6 +112,7 @@ Public Class rss_parser
             myWebResponse = myWebRequest.GetResponse()
             ' A non-OK status or any exception both yield "", the same as an empty token.
             If myWebResponse.StatusCode <> System.Net.HttpStatusCode.OK Then
+                myWebResponse.Close()
                 Return ""
             End If
 

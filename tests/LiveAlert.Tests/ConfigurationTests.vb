@@ -17,6 +17,13 @@ Public Class ConfigurationTests
             Assert.Equal("4522", GetSetting("ForexAlert", "Settings", "PostID", ""))
             Assert.True(okButton.Enabled)
 
+            Settings("FeedAddress") = "http://localhost:8087/?key="
+            Using ServeOnce(200)
+                Assert.StartsWith("Success!", ClickAndReadMessage(Find(Of Button)(dlg, "TestKey")))
+            End Using
+            Assert.Equal("4530", GetSetting("ForexAlert", "Settings", "PostID", ""))
+            Settings("FeedAddress") = "http://localhost:8086/?key="
+
             txtKey.Text &= "x"
             Assert.False(okButton.Enabled)
             txtKey.Text = KnownKey

@@ -19,6 +19,7 @@ Public MustInherit Class FeedTest
 
     Protected Sub New()
         IO.File.WriteAllText(PostsFile, Posts)
+        Settings("FeedAddress") = "http://localhost:8086/?key="
         PutBack("", "")
     End Sub
 
@@ -44,6 +45,22 @@ Public MustInherit Class FeedTest
         If key <> "" Then SaveSetting("ForexAlert", "Settings", "Key", key)
         If postID <> "" Then SaveSetting("ForexAlert", "Settings", "PostID", postID)
     End Sub
+
+    ' Answers one request on localhost:8087 with the status given and a feed whose item links to
+    ' post 4530 with more after its number.
+    Friend Shared Function ServeOnce(ByVal status As Integer) As System.Net.HttpListener
+        Dim listener As New System.Net.HttpListener
+        listener.Prefixes.Add("http://localhost:8087/")
+        listener.Start()
+        listener.BeginGetContext(Sub(result)
+                                     Dim response = listener.EndGetContext(result).Response
+                                     Dim body = Text.Encoding.UTF8.GetBytes("<rss><item><title>EUR/JPY sell</title><link>http://site/?p=4530#comments</link></item></rss>")
+                                     response.StatusCode = status
+                                     response.OutputStream.Write(body, 0, body.Length)
+                                     response.Close()
+                                 End Sub, Nothing)
+        Return listener
+    End Function
 
     Protected Shared Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
         Return CType(form.Controls.Find(name, True)(0), T)

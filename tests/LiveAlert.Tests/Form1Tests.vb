@@ -39,6 +39,13 @@ Public Class Form1Tests
             Poll(form)
             Assert.StartsWith("USD/JPY buy" & vbCrLf, txtAlert.Text)
             Assert.Equal("4523", GetSetting("ForexAlert", "Settings", "PostID", ""))
+
+            Settings("FeedAddress") = "http://localhost:8087/?key="
+            Using ServeOnce(200)
+                Poll(form)
+            End Using
+            Assert.StartsWith("EUR/JPY sell" & vbCrLf, txtAlert.Text)
+            Assert.Equal("4530", GetSetting("ForexAlert", "Settings", "PostID", ""))
         End Using
     End Sub
 
@@ -49,11 +56,7 @@ Public Class Form1Tests
             form.Show()
             SaveSetting("ForexAlert", "Settings", "Key", KnownKey)
             Settings("FeedAddress") = "http://localhost:1/?key="
-            Try
-                Poll(form)
-            Finally
-                Settings("FeedAddress") = "http://localhost:8086/?key="
-            End Try
+            Poll(form)
             Assert.Equal("", Find(Of TextBox)(form, "txtAlert").Text)
             Assert.Equal("", GetSetting("ForexAlert", "Settings", "PostID", ""))
         End Using

@@ -31,20 +31,8 @@ Public Class RssParserTests
         Assert.Equal("", rss.download_rss("", "http://"))
         Assert.Equal("", rss.download_rss("key", "http://localhost:1/?key=key"))
 
-        Dim listener As New System.Net.HttpListener
-        listener.Prefixes.Add("http://localhost:8087/")
-        listener.Start()
-        Try
-            listener.BeginGetContext(Sub(result)
-                                         Dim response = listener.EndGetContext(result).Response
-                                         Dim body = Text.Encoding.UTF8.GetBytes("<rss><item><title>t</title></item></rss>")
-                                         response.StatusCode = 202
-                                         response.OutputStream.Write(body, 0, body.Length)
-                                         response.Close()
-                                     End Sub, Nothing)
+        Using FeedTest.ServeOnce(202)
             Assert.Equal("", rss.download_rss("key", "http://localhost:8087/?key=key"))
-        Finally
-            listener.Close()
-        End Try
+        End Using
     End Sub
 End Class
