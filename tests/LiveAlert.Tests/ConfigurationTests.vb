@@ -22,7 +22,7 @@ Public Class ConfigurationTests
                 Assert.StartsWith("Success!", ClickAndReadMessage(Find(Of Button)(dlg, "TestKey")))
             End Using
             Assert.Equal("4530", GetSetting("ForexAlert", "Settings", "PostID", ""))
-            Settings("FeedAddress") = "http://localhost:8086/?key="
+            Settings("FeedAddress") = FeedAddress
 
             txtKey.Text &= "x"
             Assert.False(okButton.Enabled)

@@ -8,6 +8,7 @@ Public MustInherit Class FeedTest
     Implements IDisposable
 
     Protected Const KnownKey As String = "test-key"
+    Protected Const FeedAddress As String = "http://localhost:8086/?key="
     Protected Const Posts As String =
         "4521|Mon, 14 Dec 2026 09:00:00 +0000|EUR/USD buy|Buy at 1.0520<br>Stop at 1.0480" & vbLf &
         "4522|Tue, 15 Dec 2026 09:00:00 +0000|GBP/USD sell|<p>Sell at 1.2650</p><p>It&#8217;s short</p>" & vbLf
@@ -19,7 +20,7 @@ Public MustInherit Class FeedTest
 
     Protected Sub New()
         IO.File.WriteAllText(PostsFile, Posts)
-        Settings("FeedAddress") = "http://localhost:8086/?key="
+        Settings("FeedAddress") = FeedAddress
         PutBack("", "")
     End Sub
 
@@ -31,9 +32,7 @@ Public MustInherit Class FeedTest
         Dim server As New FeedServer.FeedServer(8086, PostsFile, {KnownKey})
         server.Start()
         Dim mySettings = GetType(LiveAlert.Form1).Assembly.GetType("LiveAlert.My.MySettings")
-        Dim settings = CType(mySettings.GetProperty("Default").GetValue(Nothing), System.Configuration.ApplicationSettingsBase)
-        settings("FeedAddress") = "http://localhost:8086/?key="
-        Return settings
+        Return CType(mySettings.GetProperty("Default").GetValue(Nothing), System.Configuration.ApplicationSettingsBase)
     End Function
 
     Private Shared Sub PutBack(ByVal key As String, ByVal postID As String)
