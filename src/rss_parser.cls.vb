@@ -4,7 +4,6 @@ Public Class rss_parser
     Public Function parse_xml_field(ByVal xml As String, ByVal fieldname As String) As String
 
         Dim tag_start_index As Integer
-        Dim tag_end_start_index As Integer
 
         Dim tag_content_start_index As Integer
         Dim tag_content_end_start_index As Integer
@@ -49,11 +48,6 @@ Public Class rss_parser
         Dim item_pubdate As String
         Dim item_content As String
         Dim guid As String
-
-        Dim mydate As DateTime
-
-        Dim index As Integer
-        index = 0
 
         Dim item As String = parse_xml_field(xmldata, "item")
 
