@@ -73,11 +73,11 @@ Public Class rss_parser
         item_content = item_content.Replace("<![CDATA[", "")
         item_content = item_content.Replace("]]>", "")
 
-        new_item(1) = item_title.ToString
-        new_item(2) = item_pubdate.ToString
-        new_item(3) = item_link.ToString
-        new_item(4) = parse_html_entities(item_content.ToString)
-        new_item(5) = guid.ToString
+        new_item(1) = item_title
+        new_item(2) = item_pubdate
+        new_item(3) = item_link
+        new_item(4) = parse_html_entities(item_content)
+        new_item(5) = guid
 
         Return new_item
 
@@ -118,7 +118,7 @@ Public Class rss_parser
             myResponseString = ""
         End Try
 
-        Return myResponseString.ToString()
+        Return myResponseString
 
     End Function
 
